@@ -241,6 +241,12 @@ public class FormMain : Form
         InitializeComponent();
     }
 
+    [STAThread]
+    static void Main()
+    {
+        Application.Run(new FormMain());
+    }
+
     private void loadSampleData()
     {
         // Load the sample data file
