@@ -7,7 +7,8 @@ using Xunit;
 
 public class FormMainTests : IDisposable
 {
-    // FormMain as Main builds it, shown (Mono's ListView sorts only with a handle).
+    // FormMain as Main builds it, shown (Mono's ListView sorts only with a handle). 003's tests
+    // compile this file against their own FormMain.
     readonly FormMain form = new FormMain();
 
     public FormMainTests()
@@ -21,14 +22,24 @@ public class FormMainTests : IDisposable
         form.Dispose();
     }
 
+    // 001 keeps its controls in fields named with a leading underscore, 003 without.
     static T Field<T>(object owner, string name)
     {
-        return (T)owner.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(owner);
+        const BindingFlags flags = BindingFlags.NonPublic | BindingFlags.Instance;
+        var field = owner.GetType().GetField("_" + name, flags) ?? owner.GetType().GetField(name, flags);
+        return (T)field.GetValue(owner);
+    }
+
+    // A ToolStripMenuItem in 001, a MenuItem in 003.
+    void ClickMenu(string name)
+    {
+        object item = Field<object>(form, name);
+        item.GetType().GetMethod("PerformClick").Invoke(item, null);
     }
 
     ListView List
     {
-        get { return Field<ListView>(form, "_listView1"); }
+        get { return Field<ListView>(form, "listView1"); }
     }
 
     string[] Column(int index)
@@ -67,7 +78,7 @@ public class FormMainTests : IDisposable
         foreach (ColumnHeader header in List.Columns) {
             header.Width = 5;
         }
-        Field<ToolStripMenuItem>(form, "_menuToolColumnWidth").PerformClick();
+        ClickMenu("menuToolColumnWidth");
         using (var graphics = form.CreateGraphics()) {
             foreach (ColumnHeader header in List.Columns) {
                 Assert.True(header.Width >= (int)graphics.MeasureString(header.Text, List.Font).Width + 40, header.Text);
@@ -95,7 +106,7 @@ public class FormMainTests : IDisposable
             }
         };
         timer.Start();
-        Field<ToolStripMenuItem>(form, "_menuHelpAbout").PerformClick();
+        ClickMenu("menuHelpAbout");
         timer.Dispose();
         Assert.Equal("File Version " + typeof(FormMain).Assembly.GetName().Version + " Standard Edition", shown);
         Assert.True(okClosed);
@@ -104,7 +115,7 @@ public class FormMainTests : IDisposable
     [Fact]
     public void ExitClosesTheForm()
     {
-        Field<ToolStripMenuItem>(form, "_menuFileExit").PerformClick();
+        ClickMenu("menuFileExit");
         Application.DoEvents();
         Assert.True(form.IsDisposed);
     }
