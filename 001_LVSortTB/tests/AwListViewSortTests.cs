@@ -64,6 +64,19 @@ public class AwListViewSortTests : IDisposable
     }
 
     [Fact]
+    public void FixedModeWithoutAColumnSortsNothingFirstThenReusesTheLastColumn()
+    {
+        Fill("2", "10", "1");
+        var sort = new AwListViewSort(list, AwListViewSortType.Descending);
+        sort.Sort(-1, AwListViewColumnType.Numeric);
+        Assert.Equal(new[] { "2", "10", "1" }, Values());
+        sort.Sort(0, AwListViewColumnType.Numeric);
+        Fill("2", "10", "1");
+        sort.Sort(-1, AwListViewColumnType.Numeric);
+        Assert.Equal(new[] { "10", "2", "1" }, Values());
+    }
+
+    [Fact]
     public void ColumnTypeChoosesTextNumberOrDateOrder()
     {
         Fill("9", "10");
@@ -74,6 +87,17 @@ public class AwListViewSortTests : IDisposable
         Fill("2021-12-1", "2021-3-5");
         new AwListViewSort(list, AwListViewSortType.Ascending).Sort(0, AwListViewColumnType.DateTime);
         Assert.Equal(new[] { "2021-3-5", "2021-12-1" }, Values());
+    }
+
+    [Fact]
+    public void EmptyCellsSortBeforeNumbersAndDates()
+    {
+        Fill("2", "", "1");
+        new AwListViewSort(list, AwListViewSortType.Ascending).Sort(0, AwListViewColumnType.Numeric);
+        Assert.Equal(new[] { "", "1", "2" }, Values());
+        Fill("2021-12-1", "", "2021-3-5");
+        new AwListViewSort(list, AwListViewSortType.Ascending).Sort(0, AwListViewColumnType.DateTime);
+        Assert.Equal(new[] { "", "2021-3-5", "2021-12-1" }, Values());
     }
 
     [Fact]

@@ -52,6 +52,18 @@ Public Class AwListViewSortTests
     End Sub
 
     <Fact>
+    Public Sub FixedModeWithoutAColumnSortsNothingFirstThenReusesTheLastColumn()
+        Fill("2", "10", "1")
+        Dim sort As New AwListViewSort(list, AwListViewSortType.Descending)
+        sort.Sort(-1, AwListViewColumnType.Numeric)
+        Assert.Equal(New String() {"2", "10", "1"}, Values())
+        sort.Sort(0, AwListViewColumnType.Numeric)
+        Fill("2", "10", "1")
+        sort.Sort(-1, AwListViewColumnType.Numeric)
+        Assert.Equal(New String() {"10", "2", "1"}, Values())
+    End Sub
+
+    <Fact>
     Public Sub ColumnTypeChoosesTextNumberOrDateOrder()
         Fill("9", "10")
         Call New AwListViewSort(list, AwListViewSortType.Ascending).Sort(0, AwListViewColumnType.String)
@@ -61,6 +73,16 @@ Public Class AwListViewSortTests
         Fill("2021-12-1", "2021-3-5")
         Call New AwListViewSort(list, AwListViewSortType.Ascending).Sort(0, AwListViewColumnType.DateTime)
         Assert.Equal(New String() {"2021-3-5", "2021-12-1"}, Values())
+    End Sub
+
+    <Fact>
+    Public Sub EmptyCellsSortBeforeNumbersAndDates()
+        Fill("2", "", "1")
+        Call New AwListViewSort(list, AwListViewSortType.Ascending).Sort(0, AwListViewColumnType.Numeric)
+        Assert.Equal(New String() {"", "1", "2"}, Values())
+        Fill("2021-12-1", "", "2021-3-5")
+        Call New AwListViewSort(list, AwListViewSortType.Ascending).Sort(0, AwListViewColumnType.DateTime)
+        Assert.Equal(New String() {"", "2021-3-5", "2021-12-1"}, Values())
     End Sub
 
     <Fact>

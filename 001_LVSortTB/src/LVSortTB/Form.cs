@@ -296,9 +296,9 @@ public class FormMain : Form
                 ListViewItem listViewItem = new ListViewItem(subitems);
                 this.listView1.Items.Add(listViewItem);
             }
-
-            textReader.Close();
         } catch {
+        } finally {
+            textReader.Close();
         }
 
         // Called with null sender and args because the handler ignores both; widths are fitted
@@ -327,7 +327,6 @@ public class FormMain : Form
 
     private void menuToolColumnWidth_Click(object sender, System.EventArgs e)
     {
-        // The Graphics object is not disposed here.
         Graphics graphics = this.CreateGraphics();
         graphics.PageUnit = GraphicsUnit.Pixel;
 
@@ -348,6 +347,7 @@ public class FormMain : Form
         }
 
         this.listView1.EndUpdate();
+        graphics.Dispose();
     }
 
     private void menuHelpReadme_Click(object sender, System.EventArgs e)
@@ -372,6 +372,7 @@ public class FormMain : Form
     {
         FormDlgAbout formDlgAbout = new FormDlgAbout();
         formDlgAbout.ShowDialog(this);
+        formDlgAbout.Dispose();
     }
 
     private void listView1_ColumnClick(object sender, System.Windows.Forms.ColumnClickEventArgs e)

@@ -80,9 +80,9 @@ Public Class FormMain
                 lvItem = New ListViewItem(items)
                 listView1.Items.Add(lvItem)
             End While
-
-            sr.Close()
         Catch
+        Finally
+            sr.Close()
         End Try
 
         ' すべてのコラムの幅を設定
@@ -125,6 +125,7 @@ Public Class FormMain
             End If
         Next
         listView1.EndUpdate()
+        grp.Dispose()
     End Sub
 
     Private Sub menuHelpReadme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuHelpReadme.Click
@@ -151,6 +152,7 @@ Public Class FormMain
    Private Sub menuHelpAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuHelpAbout.Click
       Dim dlg As FormDlgAbout = New FormDlgAbout()
         dlg.ShowDialog(Me)
+        dlg.Dispose()
    End Sub
 
    ' リストビューのコラムがクリックされたときにソートする

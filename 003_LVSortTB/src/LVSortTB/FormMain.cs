@@ -130,12 +130,13 @@ namespace LVSortTB
 					// Add a list view item
 					listView1.Items.Add(li);
 				}
-
-				// Close is reached only when every line reads without error.
-				sr.Close();
 			}
 			catch
 			{
+			}
+			finally
+			{
+				sr.Close();
 			}
 			
 			// This runs even when reading failed, so any columns already added still get fitted
@@ -200,6 +201,7 @@ namespace LVSortTB
 				}
 			}
 			this.listView1.EndUpdate();		// End the drawing update of the list view
+			g.Dispose();
 		}
 		
 		/// <summary>
@@ -244,6 +246,7 @@ namespace LVSortTB
 		{
 			FormDlgAbout f = new FormDlgAbout();
 			f.ShowDialog(this);
+			f.Dispose();
 		}
 
 		/// <summary>

@@ -105,6 +105,15 @@ public class AwListViewSort
             }
         }
 
+        // In a fixed order, -1 also means the column sorted just before; with none, do not sort
+        if (ColumnNo < 0) {
+            if (this._columnNumberNow < 0) {
+                return;
+            }
+            ColumnNo = this._columnNumberNow;
+        }
+        this._columnNumberNow = ColumnNo;
+
         // Do not sort
         if (this._sortTypeNow == AwListViewSortType.None) {
             return;
@@ -211,9 +220,15 @@ public class AwListViewItemComparerNumeric : IComparer
         string aSubitemText = ((ListViewItem)x).SubItems[this._columnNumber].Text;
         string bSubitemText = ((ListViewItem)y).SubItems[this._columnNumber].Text;
 
-        // Decimal.Parse throws on empty or non-numeric text, and that exception escapes the sort;
-        // the subtraction could overflow for values near the decimal limits.
-        decimal comparedValue = Decimal.Parse(aSubitemText) - Decimal.Parse(bSubitemText);
+        // Empty or non-numeric text sorts before every number; the subtraction could overflow for
+        // values near the decimal limits.
+        decimal aValue, bValue;
+        bool aIsNumber = Decimal.TryParse(aSubitemText, out aValue);
+        bool bIsNumber = Decimal.TryParse(bSubitemText, out bValue);
+        if (aIsNumber != bIsNumber) {
+            return (aIsNumber ? this._rankIfNotSame : -1 * this._rankIfNotSame);
+        }
+        decimal comparedValue = aValue - bValue;
         if (comparedValue == 0) {
             return this._rankIfSame;
         } else {
@@ -251,9 +266,15 @@ public class AwListViewItemComparerDateTime : IComparer
         string aSubitemText = ((ListViewItem)x).SubItems[this._columnNumber].Text;
         string bSubitemText = ((ListViewItem)y).SubItems[this._columnNumber].Text;
 
-        // Parsing uses the current culture's date format, and unparseable text throws out of the
-        // sort.
-        TimeSpan comparedValue = System.DateTime.Parse(aSubitemText) - System.DateTime.Parse(bSubitemText);
+        // Parsing uses the current culture's date format; empty or unparseable text sorts before
+        // every date.
+        System.DateTime aValue, bValue;
+        bool aIsDate = System.DateTime.TryParse(aSubitemText, out aValue);
+        bool bIsDate = System.DateTime.TryParse(bSubitemText, out bValue);
+        if (aIsDate != bIsDate) {
+            return (aIsDate ? this._rankIfNotSame : -1 * this._rankIfNotSame);
+        }
+        TimeSpan comparedValue = aValue - bValue;
         if (comparedValue.Ticks == 0) {
             return this._rankIfSame;
         } else {

@@ -40,8 +40,11 @@ Public Class AwListViewSort
                 Exit Sub
             End If
         Else
-            ' Ascending, Descending and None are used as specified
+            ' Ascending, Descending and None are used as specified; -1 again means the last column
             _sortTypeNow = _sortTypeSpecified
+            If ColumnNo < 0 Then ColumnNo = _columnNumberNow
+            If ColumnNo < 0 Then Exit Sub
+            _columnNumberNow = ColumnNo
         End If
 
         If _sortTypeNow = AwListViewSortType.None Then Exit Sub
@@ -113,8 +116,11 @@ Public Class AwListViewItemComparerNumeric
         Dim aSubitemText As String = CType(x, ListViewItem).SubItems(_columnNumber).Text
         Dim bSubitemText As String = CType(y, ListViewItem).SubItems(_columnNumber).Text
 
-        ' Text that is no number throws out of the sort
-        Dim comparedValue As Decimal = Decimal.Parse(aSubitemText) - Decimal.Parse(bSubitemText)
+        ' Text that is no number, such as an empty cell, sorts before every number
+        Dim aValue, bValue As Decimal
+        Dim aIsNumber As Boolean = Decimal.TryParse(aSubitemText, aValue)
+        If aIsNumber <> Decimal.TryParse(bSubitemText, bValue) Then Return If(aIsNumber, _rankIfNotSame, -_rankIfNotSame)
+        Dim comparedValue As Decimal = aValue - bValue
         If comparedValue = 0 Then Return _rankIfSame
         Return If(comparedValue > 0, _rankIfNotSame, -_rankIfNotSame)
     End Function
@@ -140,8 +146,11 @@ Public Class AwListViewItemComparerDateTime
         Dim aSubitemText As String = CType(x, ListViewItem).SubItems(_columnNumber).Text
         Dim bSubitemText As String = CType(y, ListViewItem).SubItems(_columnNumber).Text
 
-        ' Parsed in the current culture; text that is no date throws out of the sort
-        Dim comparedValue As TimeSpan = System.DateTime.Parse(aSubitemText) - System.DateTime.Parse(bSubitemText)
+        ' Parsed in the current culture; text that is no date, such as an empty cell, sorts before every date
+        Dim aValue, bValue As System.DateTime
+        Dim aIsDate As Boolean = System.DateTime.TryParse(aSubitemText, aValue)
+        If aIsDate <> System.DateTime.TryParse(bSubitemText, bValue) Then Return If(aIsDate, _rankIfNotSame, -_rankIfNotSame)
+        Dim comparedValue As TimeSpan = aValue - bValue
         If comparedValue.Ticks = 0 Then Return _rankIfSame
         Return If(comparedValue.Ticks > 0, _rankIfNotSame, -_rankIfNotSame)
     End Function
