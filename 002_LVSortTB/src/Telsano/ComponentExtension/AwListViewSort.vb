@@ -119,7 +119,8 @@ Public Class AwListViewItemComparerNumeric
         ' Text that is no number, such as an empty cell, sorts before every number
         Dim aValue, bValue As Decimal
         Dim aIsNumber As Boolean = Decimal.TryParse(aSubitemText, aValue)
-        If aIsNumber <> Decimal.TryParse(bSubitemText, bValue) Then Return If(aIsNumber, _rankIfNotSame, -_rankIfNotSame)
+        Dim bIsNumber As Boolean = Decimal.TryParse(bSubitemText, bValue)
+        If aIsNumber <> bIsNumber Then Return If(aIsNumber, _rankIfNotSame, -_rankIfNotSame)
         Dim comparedValue As Decimal = aValue - bValue
         If comparedValue = 0 Then Return _rankIfSame
         Return If(comparedValue > 0, _rankIfNotSame, -_rankIfNotSame)
@@ -149,7 +150,8 @@ Public Class AwListViewItemComparerDateTime
         ' Parsed in the current culture; text that is no date, such as an empty cell, sorts before every date
         Dim aValue, bValue As System.DateTime
         Dim aIsDate As Boolean = System.DateTime.TryParse(aSubitemText, aValue)
-        If aIsDate <> System.DateTime.TryParse(bSubitemText, bValue) Then Return If(aIsDate, _rankIfNotSame, -_rankIfNotSame)
+        Dim bIsDate As Boolean = System.DateTime.TryParse(bSubitemText, bValue)
+        If aIsDate <> bIsDate Then Return If(aIsDate, _rankIfNotSame, -_rankIfNotSame)
         Dim comparedValue As TimeSpan = aValue - bValue
         If comparedValue.Ticks = 0 Then Return _rankIfSame
         Return If(comparedValue.Ticks > 0, _rankIfNotSame, -_rankIfNotSame)
