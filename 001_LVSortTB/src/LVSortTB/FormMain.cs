@@ -8,7 +8,6 @@ using System.Text;
 using System.ComponentModel;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
-using Microsoft.VisualBasic;
 using Telsano.ComponentExtension;
 
 
@@ -259,16 +258,14 @@ public class FormMain : Form
         try {
             string lineString = textReader.ReadLine();
             string[] columns = lineString.Split(new char[]{','});
-            // "columns.Length - 1 + 1" is just columns.Length, giving one type entry per
-            // comma-separated field on the first line.
-            this._listViewColumnType = new AwListViewColumnType[columns.Length - 1 + 1];
-            for (int idx = 0, last = columns.Length - 1; idx <= last; ++idx) {
+            this._listViewColumnType = new AwListViewColumnType[columns.Length];
+            for (int idx = 0; idx < columns.Length; ++idx) {
                 string column = columns[idx];
-                if (string.CompareOrdinal(column, "String") == 0) {
+                if (column == "String") {
                     this._listViewColumnType[idx] = AwListViewColumnType.String;
-                } else if (string.CompareOrdinal(column, "Numeric") == 0) {
+                } else if (column == "Numeric") {
                     this._listViewColumnType[idx] = AwListViewColumnType.Numeric;
-                } else if (string.CompareOrdinal(column, "DateTime") == 0) {
+                } else if (column == "DateTime") {
                     this._listViewColumnType[idx] = AwListViewColumnType.DateTime;
                 } else {
                     this._listViewColumnType[idx] = AwListViewColumnType.Object;
@@ -280,7 +277,7 @@ public class FormMain : Form
             // Headers come from the second line; if it has fewer fields than the type line, the
             // extra types are unused, and if it has more, clicking those columns indexes past
             // _listViewColumnType.
-            for (int idx = 0, last = columns.Length - 1; idx <= last; ++idx) {
+            for (int idx = 0; idx < columns.Length; ++idx) {
                 ColumnHeader listViewColumnHeader = new ColumnHeader();
                 listViewColumnHeader.Text = columns[idx];
                 this.listView1.Columns.Add(listViewColumnHeader);
@@ -336,8 +333,7 @@ public class FormMain : Form
             // Width -2 asks the list view to size the column to its content and header; the header
             // text check below then enforces a minimum.
             listViewColumnHeader.Width = -2;
-            SizeF measureStringSize;
-            measureStringSize = graphics.MeasureString(listViewColumnHeader.Text, this.listView1.Font);
+            SizeF measureStringSize = graphics.MeasureString(listViewColumnHeader.Text, this.listView1.Font);
             // Minimum width is the measured header text plus 40 pixels of margin, e.g. a 61.6 px
             // header gives 62 + 40 = 102.
             int listViewColumnWidth = System.Convert.ToInt32(Math.Round(measureStringSize.Width) + 40);
@@ -354,7 +350,7 @@ public class FormMain : Form
     {
         try {
             System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath + @"\Readme_En.txt");
-        } catch (Exception ex) {
+        } catch {
             string message = "Readme file is not found.    ";
             MessageBox.Show(message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
         }
@@ -386,10 +382,6 @@ public class FormMain : Form
 
 public struct AppEdition
 {
-    /// <summary>
-    /// Holds no data; the type exists only for its edition-name constants.
-    /// </summary>
-    private string dummy;
     public const string LightEdition = "Light Edition";
     public const string StandardEdition = "Standard Edition";
     public const string ProfessionalEdition = "Professional Edition";
