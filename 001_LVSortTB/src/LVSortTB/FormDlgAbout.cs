@@ -3,7 +3,6 @@ namespace LVSortTB
 
 using System;
 using System.Windows.Forms;
-using Microsoft.VisualBasic;
 
 
 public partial class FormDlgAbout : System.Windows.Forms.Form
@@ -66,7 +65,7 @@ public partial class FormDlgAbout : System.Windows.Forms.Form
         try {
             // The label text is used unchanged as the mailto address; launch failures are
             // swallowed, so nothing tells the user it failed.
-            System.Diagnostics.Process myProcess = System.Diagnostics.Process.Start("mailto:" + this.lblMailAddress.Text);
+            System.Diagnostics.Process.Start("mailto:" + this.lblMailAddress.Text);
         } catch {
         }
 
@@ -84,7 +83,7 @@ public partial class FormDlgAbout : System.Windows.Forms.Form
         _reentrantFlag = true;
 
         try {
-            System.Diagnostics.Process myProcess = System.Diagnostics.Process.Start("http://www.vendor.example");
+            System.Diagnostics.Process.Start("http://www.vendor.example");
         } catch {
         }
 
