@@ -1,7 +1,6 @@
 namespace Telsano.ComponentExtension
 {
 using System;
-using System.Collections.Generic;
 using System.Collections;
 using System.Windows.Forms;
 
@@ -134,7 +133,7 @@ public class AwListViewSort
                 break;
             case AwListViewColumnType.String:
             default:
-                // Unknown data types fall back to ordinal-insensitive culture string comparison
+                // Unknown data types fall back to culture-sensitive string comparison
                 // via Comparer.Default.
                 listViewItemSorter = new AwListViewItemComparerString(ColumnNo, this._sortTypeNow);
                 break;
@@ -313,26 +312,26 @@ public class AwListViewItemComparerObject : IComparer
         // any other pair reports equal, so mixed columns keep no defined order.
         string aSubitemText = ((ListViewItem)x).SubItems[this._columnNumber].Text;
         string bSubitemText = ((ListViewItem)y).SubItems[this._columnNumber].Text;
-        bool aObject;
-        bool bObject;
+        bool aIsBoolean;
+        bool bIsBoolean;
 
-        aObject = false;
+        aIsBoolean = false;
         try {
             bool.Parse(aSubitemText);
-            aObject = true;
+            aIsBoolean = true;
         } catch {
-            aObject = false;
+            aIsBoolean = false;
         }
 
-        bObject = false;
+        bIsBoolean = false;
         try {
             bool.Parse(bSubitemText);
-            bObject = true;
+            bIsBoolean = true;
         } catch {
-            bObject = false;
+            bIsBoolean = false;
         }
 
-        if (aObject && bObject) {
+        if (aIsBoolean && bIsBoolean) {
             int comparedValue = Comparer.Default.Compare(bool.Parse(aSubitemText), bool.Parse(bSubitemText));
             if (comparedValue == 0) {
                 return this._rankIfSame;

@@ -177,11 +177,11 @@ Public Class AwListViewItemComparerObject
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
         Dim aSubitemText As String = CType(x, ListViewItem).SubItems(_columnNumber).Text
         Dim bSubitemText As String = CType(y, ListViewItem).SubItems(_columnNumber).Text
-        Dim aObject, bObject As Boolean
+        Dim aValue, bValue As Boolean
 
-        If Not (Boolean.TryParse(aSubitemText, aObject) AndAlso Boolean.TryParse(bSubitemText, bObject)) Then Return 0
+        If Not (Boolean.TryParse(aSubitemText, aValue) AndAlso Boolean.TryParse(bSubitemText, bValue)) Then Return 0
 
-        Dim comparedValue As Integer = Comparer.Default.Compare(aObject, bObject)
+        Dim comparedValue As Integer = Comparer.Default.Compare(aValue, bValue)
         If comparedValue = 0 Then Return _rankIfSame
         Return If(comparedValue > 0, _rankIfNotSame, -_rankIfNotSame)
     End Function
